@@ -26,9 +26,9 @@ Public Class frmFind
         Dim udpC As New UdpClient()
         udpC.EnableBroadcast = True
         Try
-            'always send it to the 225.12.13.14:31001 server... 
+            'always send it to the server at the DeviceAddress setting, port 31001... 
             'Will receive at the port defined in the ip endpoint (in this case, 31002)
-            udpC.Send(tosend, tosend.Length, "225.12.13.14", 31001)
+            udpC.Send(tosend, tosend.Length, ConfigurationManager.AppSettings("DeviceAddress"), 31001)
         Catch ex As Exception
         End Try
         udpC.Close()
@@ -245,7 +245,7 @@ Public Class frmFind
         Dim udpC As New UdpClient()
         udpC.EnableBroadcast = True
         Try
-            udpC.Send(tosend, tosend.Length, "225.12.13.14", 31001)
+            udpC.Send(tosend, tosend.Length, ConfigurationManager.AppSettings("DeviceAddress"), 31001)
         Catch ex As Exception
         End Try
         udpC.Close()
