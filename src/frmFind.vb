@@ -212,15 +212,15 @@ Public Class frmFind
         Me.Close()
     End Sub
 
-    Private Sub lstResults_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lstResults_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstResults.DoubleClick
         If lstResults.Items.Count = 0 Then Exit Sub
 
-        SelectedIPAddress = lstResults.SelectedItems(0).Text
+        SelectedIPAddress = lstResults.SelectedItems(0).SubItems(1).Text
         Me.Close()
     End Sub
 
-    Private Sub lstResults_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
+    Private Sub lstResults_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstResults.SelectedIndexChanged
+        ClickedOnList()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click

@@ -75,4 +75,27 @@ Public Class FindTests
         Assert.Equal({"Centro-CM"}, Column(0))
         Assert.Equal({"00:01:02:03:04:05"}, Column(3))
     End Sub
+
+    ' two rows, the second at 10.0.0.6 and selected alone
+    Private Sub SelectTheSecondOfTwo()
+        f.InterpretResponse(reply)
+        reply(19) = 6
+        f.InterpretResponse(reply)
+        f.lstResults.Items(0).Selected = False
+        f.lstResults.Items(1).Selected = True
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickHandsOnTheSelectedAddress()
+        SelectTheSecondOfTwo()
+        Raise(f.lstResults, "OnDoubleClick")
+        Assert.Equal("10.0.0.6", f.SelectedIPAddress)
+        Assert.True(f.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub HighlightFollowsTheSelection()
+        SelectTheSecondOfTwo()
+        Assert.Equal({f.lstResults.BackColor, Color.LightBlue}, f.lstResults.Items.Cast(Of ListViewItem).Select(Function(li) li.SubItems(1).BackColor))
+    End Sub
 End Class
