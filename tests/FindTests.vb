@@ -30,11 +30,8 @@ Public Class FindTests
 
     <Fact>
     Public Sub SetFormLanguageShowsTheStringTable()
-        Dim texts = {f.ColumnHeader1, f.ColumnHeader2, f.ColumnHeader3}
         f.Text = "" : f.Label2.Text = "" : f.Label9.Text = "" : f.btnConnect.Text = ""
-        For Each h In texts
-            h.Text = ""
-        Next
+        f.ColumnHeader1.Text = "" : f.ColumnHeader2.Text = "" : f.ColumnHeader3.Text = ""
         f.SetFormLanguage()
         Assert.Equal({"Network Search", "Searching Network...", "Centro-C units found on network:", "IP Address", "Subnet Mask", "MAC Address", "Connect"},
                      {f.Text, f.Label2.Text, f.Label9.Text, f.ColumnHeader1.Text, f.ColumnHeader2.Text, f.ColumnHeader3.Text, f.btnConnect.Text})
