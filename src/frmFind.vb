@@ -30,15 +30,18 @@ Public Class frmFind
             'Will receive at the port defined in the ip endpoint (in this case, 31002)
             udpC.Send(tosend, tosend.Length, ConfigurationManager.AppSettings("DeviceAddress"), 31001)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, rm.GetString("StringERROR"), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         udpC.Close()
 
-        'receive the reply
+        'receive the replies until none comes within the timeout
         Dim retdata(1024) As Byte
         s.ReceiveTimeout = 10
         Try
-            s.Receive(retdata)
-            InterpretResponse(retdata)
+            Do
+                s.Receive(retdata)
+                InterpretResponse(retdata)
+            Loop
         Catch ex As Exception
         End Try
 
@@ -247,6 +250,7 @@ Public Class frmFind
         Try
             udpC.Send(tosend, tosend.Length, ConfigurationManager.AppSettings("DeviceAddress"), 31001)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, rm.GetString("StringERROR"), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         udpC.Close()
 
@@ -264,6 +268,7 @@ Public Class frmFind
         s.Close()
         s.Dispose()
 
+        lstResults.Items.Clear()
         SearchForDevices()
     End Sub
 End Class

@@ -1,6 +1,6 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' Each test talks to an in-process unit stand-in at 127.0.0.1 (the DeviceAddress in App.config).
+' Each test talks to in-process unit stand-ins, reached at the loopback broadcast address that App.config names.
 Public Class FindTests
     Implements IDisposable
 
@@ -38,12 +38,16 @@ Public Class FindTests
     End Sub
 
     <Fact>
-    Public Sub SearchListsTheUnit()
+    Public Sub SearchListsEachUnit()
+        Dim other As New CentroUnit.Unit("54.34", "00:1A:2B:3C:4D:5F", "192.168.1.21", "255.255.255.0", "192.168.1.78")
+        Call New Threading.Thread(AddressOf other.Serve) With {.IsBackground = True}.Start()
         f.SearchForDevices()
-        Dim row = f.lstResults.Items.Cast(Of ListViewItem).Single()
+        other.Close()
+        Dim row = f.lstResults.Items.Cast(Of ListViewItem).Single(Function(li) li.Text = "Centro-C")
         Assert.Equal({"Centro-C", "192.168.1.20", "255.255.255.0", "00:1A:2B:3C:4D:5E"}, row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
-        Assert.True(row.Selected)
-        Assert.Equal(Color.LightBlue, row.SubItems(3).BackColor)
+        Assert.Equal({"192.168.1.20", "192.168.1.21"}, Column(1).OrderBy(Function(ip) ip))
+        Assert.True(f.lstResults.Items(0).Selected)
+        Assert.Equal(Color.LightBlue, f.lstResults.Items(0).SubItems(3).BackColor)
     End Sub
 
     <Fact>
@@ -58,7 +62,7 @@ Public Class FindTests
     Public Sub SetToDhcpListsTheDhcpAddress()
         f.SearchForDevices()
         Raise(f.Button1, "OnClick")
-        Assert.Equal({"192.168.1.20", "192.168.1.77", "192.168.1.77"}, Column(1))
+        Assert.Equal({"192.168.1.77"}, Column(1))
     End Sub
 
     <Fact>

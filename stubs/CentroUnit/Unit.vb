@@ -1,10 +1,11 @@
 ' Stand-in for a Centro unit on the network, which is a device and is not rebuilt here.
 ' It listens on UDP port 31001 and answers the search request (1,0,255,255) and the set to DHCP
 ' request (3,0,255,255) with its details, sent to the requester's address on port 31002.
+' Several stand-ins share the port; a request to the broadcast address 127.255.255.255 reaches each.
 Public Class Unit
     Private ReadOnly code, mac, mask, dhcp As Byte()
     Private ip As Byte()
-    Private ReadOnly udp As New UdpClient(31001)
+    Private ReadOnly udp As New UdpClient()
 
     ' code as 1.144, MAC as 00:11:22:33:44:55, addresses as 192.168.1.20
     Public Sub New(ByVal code As String, ByVal mac As String, ByVal ip As String, ByVal mask As String, ByVal dhcp As String)
@@ -13,6 +14,8 @@ Public Class Unit
         Me.ip = IPAddress.Parse(ip).GetAddressBytes()
         Me.mask = IPAddress.Parse(mask).GetAddressBytes()
         Me.dhcp = IPAddress.Parse(dhcp).GetAddressBytes()
+        udp.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
+        udp.Client.Bind(New IPEndPoint(IPAddress.Any, 31001))
     End Sub
 
     ' Answers requests until Close.
