@@ -68,7 +68,7 @@ Public Class frmFind
         If b(0) <> 2 Then Exit Sub
 
 
-        Dim second As Integer = b(1)
+        Dim replyLength As Integer = b(1)
         Dim current As Integer = 2
         Dim doneparsing As Boolean = False
 
@@ -123,7 +123,7 @@ Public Class frmFind
 
             current += b(current + 1) + 2
 
-            If current >= second Then
+            If current >= replyLength Then
                 doneparsing = True
             End If
         Loop
